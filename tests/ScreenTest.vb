@@ -92,23 +92,26 @@ Public MustInherit Class ScreenTest
         If frm Is Nothing OrElse frm.Tag Is "answered" Then Exit Sub
         frm.Tag = "answered"
         If mcolAnswer.Count = 0 Then
-            mcolSeen.Add(String.Join("|", All(frm).Select(Function(c) c.Text)))
+            mcolSeen.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(frm)))
             frm.Close()
         Else
             mcolAnswer.Dequeue()(frm)
         End If
     End Sub
 
-    Protected Sub Ini(ByVal strName As String, ByVal strValue As String)
+    ''' <summary>Sets one element of a Shift_JIS settings or definition file; returns the old value.</summary>
+    Protected Function Xml(ByVal strFile As String, ByVal strName As String, Optional ByVal strValue As String = Nothing) As String
         Dim doc As XDocument
-        Using sr As New StreamReader(mstrIni, Encoding.GetEncoding("Shift_JIS"))
+        Using sr As New StreamReader(strFile, Encoding.GetEncoding("Shift_JIS"))
             doc = XDocument.Load(sr)
         End Using
+        Xml = doc.Root.Element(strName).Value
+        If strValue Is Nothing Then Exit Function
         doc.Root.Element(strName).Value = strValue
-        Using sw As New StreamWriter(mstrIni, False, Encoding.GetEncoding("Shift_JIS"))
+        Using sw As New StreamWriter(strFile, False, Encoding.GetEncoding("Shift_JIS"))
             doc.Save(sw)
         End Using
-    End Sub
+    End Function
 
     Protected Function Csv(ByVal strName As String, ByVal ParamArray strLine() As String) As String
         Dim strFile As String = Path.Combine(mstrWork, strName)
