@@ -44,6 +44,7 @@ Public MustInherit Class ScreenTest
         gobjSyohn_Otc = New clsSyohn_Otc
         gobjPassWord = New frmPassWord
         Dim frm As mFrmMT1267 = Global.MT1267.My.MyProject.Forms.mFrmMT1267
+        mtmr.Start()
         frm.Show()
         Application.DoEvents()
         Return frm
@@ -91,12 +92,18 @@ Public MustInherit Class ScreenTest
         Dim frm As Form = Application.OpenForms.Cast(Of Form).LastOrDefault(Function(f) f.Modal AndAlso f.Visible)
         If frm Is Nothing OrElse frm.Tag Is "answered" Then Exit Sub
         frm.Tag = "answered"
+        AddHandler frm.FormClosed, Sub() frm.Tag = Nothing
         If mcolAnswer.Count = 0 Then
-            mcolSeen.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(frm)))
-            frm.Close()
+            Seen(frm)
         Else
             mcolAnswer.Dequeue()(frm)
         End If
+    End Sub
+
+    ''' <summary>A MsgBox: its text kept in mcolSeen, then closed.</summary>
+    Protected Sub Seen(ByVal frm As Form)
+        mcolSeen.Add(CStr(frm.GetType().GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance)?.GetValue(frm)))
+        frm.Close()
     End Sub
 
     ''' <summary>Sets one element of a Shift_JIS settings or definition file; returns the old value.</summary>
