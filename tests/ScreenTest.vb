@@ -93,11 +93,8 @@ Public MustInherit Class ScreenTest
         If frm Is Nothing OrElse frm.Tag Is "answered" Then Exit Sub
         frm.Tag = "answered"
         AddHandler frm.FormClosed, Sub() frm.Tag = Nothing
-        If mcolAnswer.Count = 0 Then
-            Seen(frm)
-        Else
-            mcolAnswer.Dequeue()(frm)
-        End If
+        ' Run from the message loop, so that a dialog the answer opens is answered in turn.
+        frm.BeginInvoke(If(mcolAnswer.Count = 0, AddressOf Seen, mcolAnswer.Dequeue()), frm)
     End Sub
 
     ''' <summary>A MsgBox: its text kept in mcolSeen, then closed.</summary>
