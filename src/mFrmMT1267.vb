@@ -1626,7 +1626,7 @@ Public Class mFrmMT1267
                         If gobjFileNameAry.Count = 1 Then
                             Dim Arystr As String()
                             'ファイル一覧を表示
-                            Arystr = Split(gobjFileNameAry(0).ToString(), "\")
+                            Arystr = Split(gobjFileNameAry(0).ToString(), System.IO.Path.DirectorySeparatorChar)
 
                             gstrCsvFileName = Arystr(Arystr.Length - 1)
 
