@@ -55,9 +55,9 @@ Public Class mFrmRptPrint
 
     ''' <summary>One page in points: the title, the column names of report header 0, the rows.</summary>
     Private Sub subPage描画(ByVal intPage As Integer, ByVal drw As Action(Of String, Single, Single, Single))
-        Dim sngX() As Single = {30, 80, 200, 520}
+        Dim sngX() As Single = {30, 70, 170, 440}
         drw(Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "(" & gstrPGMID & ")", 30, 24, 14)
-        drw(Format(intPage + 1, "#0") & " / " & Format(mcolPage.Count, "#0"), 760, 30, 9)
+        drw(Format(intPage + 1, "#0") & " / " & Format(mcolPage.Count, "#0"), 720, 30, 9)
         With gudt帳票ヘッダー項目Data(0)
             Dim strHead() As String = {.mstrHeaderNm1, .mstrHeaderNm2, .mstrHeaderNm3, .mstrHeaderNm4}
             For intI As Integer = 0 To 3

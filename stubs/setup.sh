@@ -1,19 +1,25 @@
 #!/usr/bin/env bash
 # Stand-in setup: installs and starts what MT1267 runs on here (mono, Xvfb, fonts, PostgreSQL in
-# place of the Oracle server) and loads src/DB/MT1267.sql once. Safe to run again.
+# place of the Oracle server, a CUPS-PDF queue in place of the printer) and loads src/DB/MT1267.sql
+# once. Safe to run again.
 set -e
 cd "$(dirname "$0")/.."
 need=""
-for p in mono-devel xvfb xauth postgresql fonts-ipafont-gothic; do
+for p in mono-devel xvfb xauth postgresql fonts-ipafont-gothic cups printer-driver-cups-pdf; do
     dpkg -s "$p" >/dev/null 2>&1 || need="$need $p"
 done
 if [ -n "$need" ]; then
     apt-get update -qq
     DEBIAN_FRONTEND=noninteractive apt-get install -y -qq $need >/dev/null
 fi
+# mono's print preview needs a printer: the default queue PDF writes to ~/PDF.
+pgrep -x cupsd >/dev/null || cupsd
+for i in $(seq 30); do lpstat -r 2>/dev/null | grep -q "is running" && break; sleep 1; done
+lpadmin -p PDF -v cups-pdf:/ -m lsb/usr/cups-pdf/CUPS-PDF_opt.ppd -E 2>/dev/null
+lpadmin -d PDF
 ver=$(ls /usr/lib/postgresql | sort -n | tail -1)
 pg_lsclusters -h | grep -q "^$ver main" || pg_createcluster "$ver" main >/dev/null
-pg_ctlcluster "$ver" main start 2>/dev/null || pg_ctlcluster "$ver" main status >/dev/null
+pg_ctlcluster "$ver" main start >/dev/null 2>&1 || pg_ctlcluster "$ver" main status >/dev/null
 psql_pg() { su postgres -c "psql -qtA -v ON_ERROR_STOP=1 $*"; }
 for i in $(seq 30); do psql_pg "-c 'SELECT 1'" >/dev/null 2>&1 && break; sleep 1; done
 [ "$(psql_pg "-c \"SELECT 1 FROM pg_roles WHERE rolname='mate'\"")" = 1 ] || psql_pg "-c \"CREATE ROLE mate LOGIN PASSWORD 'mate'\""
