@@ -29,6 +29,7 @@ Partial Class FrmMT1267_変更
         Me.btnSave.Text = "保存"
         Me.btnCancel.SetBounds(688, 236, 84, 30)
         Me.btnCancel.Text = "閉じる"
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(784, 276)
         Me.Controls.Add(Me.btnSave)

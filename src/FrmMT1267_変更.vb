@@ -38,10 +38,6 @@ Public Class FrmMT1267_変更
         End If
     End Sub
 
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        Me.Close()
-    End Sub
-
     ''' <summary>
     ''' Applies a definition to the screen and writes it to its file. One the screen can't take is
     ''' refused with message 90: the screen's definition is put back and nothing is written.

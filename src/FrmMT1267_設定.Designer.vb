@@ -23,6 +23,7 @@ Partial Class FrmMT1267_設定
         Me.btnSave.Text = "保存"
         Me.btnCancel.SetBounds(488, 76, 84, 30)
         Me.btnCancel.Text = "閉じる"
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(584, 116)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lbl取込パス, Me.txt取込パス, Me.lbl取込ファイル, Me.txt取込ファイル, Me.btnSave, Me.btnCancel})

@@ -14,8 +14,4 @@ Public Class FrmMT1267_設定
             Me.Close()
         End If
     End Sub
-
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        Me.Close()
-    End Sub
 End Class

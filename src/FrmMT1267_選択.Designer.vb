@@ -16,6 +16,7 @@ Partial Class FrmMT1267_選択
         Me.btnCancel.SetBounds(308, 316, 84, 30)
         Me.btnCancel.Text = "キャンセル"
         Me.AcceptButton = Me.btnOK
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(400, 356)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lstFile, Me.btnOK, Me.btnCancel})

@@ -22,9 +22,4 @@ Public Class FrmMT1267_選択
         mblnOutFlag = True
         Me.Close()
     End Sub
-
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        mblnOutFlag = False
-        Me.Close()
-    End Sub
 End Class

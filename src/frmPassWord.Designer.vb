@@ -21,6 +21,7 @@ Partial Class frmPassWord
         Me.btnCancel.SetBounds(168, 52, 76, 28)
         Me.btnCancel.Text = "キャンセル"
         Me.AcceptButton = Me.btnOK
+        Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
         Me.CancelButton = Me.btnCancel
         Me.ClientSize = New System.Drawing.Size(260, 92)
         Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lblPassWord, Me.txtPassWord, Me.btnOK, Me.btnCancel})

@@ -2,19 +2,16 @@
 Public Class frmPassWord
     Public mintPassWord As Integer
 
-    Private Sub frmPassWord_Shown(ByVal sender As Object, ByVal e As EventArgs) Handles Me.Shown
+    ''' <summary>The same instance is shown at each operator change: it starts empty each time.</summary>
+    Private Sub frmPassWord_VisibleChanged(ByVal sender As Object, ByVal e As EventArgs) Handles Me.VisibleChanged
+        If Not Visible Then Exit Sub
         mintPassWord = 0
         txtPassWord.Text = ""
-        txtPassWord.Focus()
+        Me.ActiveControl = txtPassWord
     End Sub
 
     Private Sub btnOK_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnOK.Click
         mintPassWord = CInt(Val(txtPassWord.Text))
-        Me.Close()
-    End Sub
-
-    Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-        mintPassWord = 0
         Me.Close()
     End Sub
 End Class

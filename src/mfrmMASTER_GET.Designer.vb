@@ -24,6 +24,7 @@ Namespace frmMASTER_GET
             Me.btnCancel.SetBounds(308, 416, 84, 30)
             Me.btnCancel.Text = "キャンセル"
             Me.AcceptButton = Me.btnOK
+            Me.btnCancel.DialogResult = System.Windows.Forms.DialogResult.Cancel
             Me.CancelButton = Me.btnCancel
             Me.ClientSize = New System.Drawing.Size(400, 456)
             Me.Controls.AddRange(New System.Windows.Forms.Control() {Me.lvwMaster, Me.btnOK, Me.btnCancel})

@@ -50,11 +50,6 @@ Namespace frmMASTER_GET
             mblnOutFlag = True
             Me.Close()
         End Sub
-
-        Private Sub btnCancel_Click(ByVal sender As Object, ByVal e As EventArgs) Handles btnCancel.Click
-            mblnOutFlag = False
-            Me.Close()
-        End Sub
     End Class
 
 End Namespace
