@@ -114,6 +114,8 @@ Public Class mFrmMT1267
         ' The definition must be read before the header is filled, because it sets gHeaderTitle,
         ' gstrMT1267Title and the line flags used below and in sub画面初期化.
         subXml_画面定義_Read()
+        ' A definition that cannot be read has closed the form already.
+        If Me.IsDisposed Then Exit Sub
 
         CntHP.mcntHP_Init()
         CntFP.mcntFP_Init()
@@ -1135,8 +1137,9 @@ Public Class mFrmMT1267
                                 ByVal intNumeric As Integer) As Boolean
         FncZero_check = True
         If intNumeric = 1 And intZero = 1 Then
-            ' CLng rounds, so a fractional value such as 0.4 counts as zero here.
-            If CLng(strData) = 0 Then
+            ' Math.Round rounds as CLng does, so a fractional value such as 0.4 counts as zero
+            ' here; the Double also takes numbers too large for a Long.
+            If Math.Round(CDbl(strData)) = 0 Then
                 FncZero_check = False
             End If
         End If
@@ -1161,7 +1164,7 @@ Public Class mFrmMT1267
             ' 9999999999999 as the largest value accepted.
             lng9Max = (10 ^ intByte) - 1
 
-            If CLng(strData) > lng9Max Then
+            If Math.Round(CDbl(strData)) > lng9Max Then
                 FncByte_check = False
             End If
         End If

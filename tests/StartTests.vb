@@ -12,4 +12,12 @@ Public Class StartTests
         Assert.Equal("1,3,11,13,21", Enabled(frm))
         Assert.True(File.Exists(mstrDef))
     End Sub
+
+    <Fact>
+    Public Sub UnreadableDefinitionClosesScreenAfterMessage()
+        File.WriteAllText(mstrDef, "not xml")
+        Dim frm = Start()
+        Assert.Equal("画面定義が読めません。", mcolSeen.Single())
+        Assert.True(frm.IsDisposed)
+    End Sub
 End Class
