@@ -18,7 +18,7 @@ Public Class clsCommDB
     Public mstrMsg_1 As String
 
     Public mstrCSV_Read_Path As String
-    Public mstrCSV_Raed_Name As String
+    Public mstrCSV_Read_Name As String
     Public mstrCSV_Read_Title As String
     Public mstrCSV_Read_File_Name As String
     Public mintCSV_Read_Status As Integer
@@ -120,7 +120,7 @@ Public Class clsCommDB
     ''' </summary>
     Public Function pfcCSV_READ_Main() As Boolean
         Try
-            If Trim(mstrCSV_Raed_Name) = "" OrElse mstrCSV_Raed_Name.IndexOfAny("*?".ToCharArray) >= 0 Then
+            If Trim(mstrCSV_Read_Name) = "" OrElse mstrCSV_Read_Name.IndexOfAny("*?".ToCharArray) >= 0 Then
                 Using dlg As New OpenFileDialog
                     dlg.Title = mstrCSV_Read_Title
                     dlg.InitialDirectory = mstrCSV_Read_Path
@@ -132,8 +132,8 @@ Public Class clsCommDB
                         mintCSV_Read_Status = 1
                     End If
                 End Using
-            ElseIf File.Exists(mstrCSV_Read_Path & "\" & mstrCSV_Raed_Name) Then
-                mstrCSV_Read_File_Name = mstrCSV_Read_Path & "\" & mstrCSV_Raed_Name
+            ElseIf File.Exists(mstrCSV_Read_Path & "\" & mstrCSV_Read_Name) Then
+                mstrCSV_Read_File_Name = mstrCSV_Read_Path & "\" & mstrCSV_Read_Name
                 mintCSV_Read_Status = 0
             Else
                 mintCSV_Read_Status = 2

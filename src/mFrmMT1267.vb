@@ -37,7 +37,7 @@ Public Class mFrmMT1267
     ''' When the shared connection is already open, it is borrowed and left open on close. Only a
     ''' connection opened here sets mblnDBOpen and is closed in FormClosed.
     ''' </summary>
-    Private Sub mFrmMT1280_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
+    Private Sub mFrmMT1267_Load(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles MyBase.Load
         gstrVER = "Ver " & Me.ProductVersion
         gstrAPL_PATH = Application.StartupPath
         gobjCommDB.mstrPATH = gstrAPL_PATH
@@ -105,7 +105,7 @@ Public Class mFrmMT1267
         End With
     End Sub
 
-    Private Sub FrmMT1280_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
+    Private Sub FrmMT1267_Shown(ByVal sender As Object, ByVal e As System.EventArgs) Handles Me.Shown
         Dim intI As Integer
         For intI = 0 To 80
             gobjSyohn_Otc.mbln有効(intI) = False
@@ -280,7 +280,7 @@ Public Class mFrmMT1267
     ''' Keys.F1 to Keys.F24 are 112 to 135, so subtracting 111 gives panel slots 1 to 24. Shift
     ''' switches the panel display while held, and KeyUp switches it back.
     ''' </summary>
-    Private Sub FrmMT1280_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
+    Private Sub FrmMT1267_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.ShiftKey Then
             CntFP.cntsubFP_Disp(2)
         ElseIf e.KeyCode >= 112 And e.KeyCode <= 135 Then
@@ -295,7 +295,7 @@ Public Class mFrmMT1267
 
     End Sub
 
-    Private Sub FrmMT1280_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
+    Private Sub FrmMT1267_KeyUp(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyUp
         If e.KeyCode = Keys.ShiftKey Then
             CntFP.cntsubFP_Disp(1)
         End If
@@ -308,7 +308,7 @@ Public Class mFrmMT1267
 
 
     Private Sub CntFP_cntFkey_Down(ByVal e As Integer) Handles CntFP.cntFkey_Down
-        Dim intPrintType As Integer
+        Dim intFile_Status As Integer
         Select Case e
 
             Case 1
@@ -352,8 +352,8 @@ Public Class mFrmMT1267
 
                 ' The PDF dialog opens only when a file name was chosen (status 0). Cancel or
                 ' other results only show a message.
-                intPrintType = subPDFFile_Out()
-                If intPrintType = 0 Then
+                intFile_Status = subPDFFile_Out()
+                If intFile_Status = 0 Then
                     gintPrintType = 3
                     FrmRptPrint.ShowDialog()
                     FrmRptPrint = Nothing
@@ -362,11 +362,11 @@ Public Class mFrmMT1267
             Case 8
                 subＣＳＶ書出処理()
             Case 9
-                Dim FrmMT1250_変更 As FrmMT1267_変更
-                FrmMT1250_変更 = New FrmMT1267_変更
-                FrmMT1250_変更.gblnRead_only = True
-                FrmMT1250_変更.ShowDialog()
-                FrmMT1250_変更 = Nothing
+                Dim FrmMT1267_変更 As FrmMT1267_変更
+                FrmMT1267_変更 = New FrmMT1267_変更
+                FrmMT1267_変更.gblnRead_only = True
+                FrmMT1267_変更.ShowDialog()
+                FrmMT1267_変更 = Nothing
                 CntFP.cntsubFP_Disp(1)
             Case 11
                 If FncCSV検索処理() Then
@@ -573,7 +573,7 @@ Public Class mFrmMT1267
     End Sub
 
 
-    Private Sub mFrmMT1280_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
+    Private Sub mFrmMT1267_FormClosed(ByVal sender As Object, ByVal e As System.Windows.Forms.FormClosedEventArgs) Handles MyBase.FormClosed
         '' グローバル初期設定値をＸｍｌファイルに登録する
         gobjCommDB.Xml初期設定.Xml担当者 = Format(glngIni担当者, "00000")
         gobjCommDB.Xml初期設定.Xml担当Level = Format(gintIni担当Level, "0")
@@ -599,7 +599,7 @@ Public Class mFrmMT1267
         Dim strMSSG As String
         Dim intError As Integer
         Dim strFile_Name As String
-        Dim intFine_Status As Integer
+        Dim intFile_Status As Integer
 
 
         With gobjCommDB
@@ -620,11 +620,11 @@ Public Class mFrmMT1267
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
         strFile_Name = gobjCommDB.mstrCSV_Write_File_Name
-        intFine_Status = gobjCommDB.mintCSV_Write_Status
+        intFile_Status = gobjCommDB.mintCSV_Write_Status
 
         ' The last write path is remembered only after the head, the column line and all error
         ' rows were written.
-        If intFine_Status = 0 Then
+        If intFile_Status = 0 Then
             If fncCSV_Write_Head() Then
                 If fncCSV_Write_Item() Then
                     With gobjCommDB
@@ -637,7 +637,7 @@ Public Class mFrmMT1267
 
                 End If
             End If
-        ElseIf intFine_Status = 1 Then
+        ElseIf intFile_Status = 1 Then
             With gobjCommDB
                 If .FncGET_MSG(21, 21) Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -645,7 +645,7 @@ Public Class mFrmMT1267
                 CntFP.cntsubFP_Disp(5)
             End With
 
-        ElseIf intFine_Status = 2 Then
+        ElseIf intFile_Status = 2 Then
             With gobjCommDB
                 If .FncGET_MSG(23, 23) Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -770,7 +770,7 @@ Public Class mFrmMT1267
     End Function
 
     Private Function FncCSV検索処理() As Boolean
-        Dim mock As FrmMT1267_選択
+        Dim FrmMT1267_選択 As FrmMT1267_選択
         Dim blnFind As Boolean
         FncCSV検索処理 = True
         With gobjCommDB
@@ -782,11 +782,11 @@ Public Class mFrmMT1267
                         'ファイル選択画面を開く
                         If FncGetFiles() Then
                             If gobjFileNameAry.Count <> 0 Then
-                                mock = New FrmMT1267_選択
-                                mock.ShowDialog()
+                                FrmMT1267_選択 = New FrmMT1267_選択
+                                FrmMT1267_選択.ShowDialog()
 
-                                If mock.mblnOutFlag = True Then
-                                    gstrCsvFileName = mock.mstrOutFileName
+                                If FrmMT1267_選択.mblnOutFlag = True Then
+                                    gstrCsvFileName = FrmMT1267_選択.mstrOutFileName
                                     ' The file name is appended to the folder path that sub画面初期化
                                     ' placed in the box.
                                     txtCSV_File.Text += "\" & gstrCsvFileName
@@ -815,12 +815,12 @@ Public Class mFrmMT1267
                 .mstrCSV_Read_Path = gstrIniCSV_READ_PATH
             End If
             .mstrCSV_Read_File_Name = "*.CSV"
-            .mstrCSV_Raed_Name = "*.CSV"
+            .mstrCSV_Read_Name = "*.CSV"
             ' For SYS_TYPE 1, the folder comes from the definition and the name from the chosen or
             ' fixed file, overriding the settings above.
             If .gintSYS_TYPE = 1 Then
                 .mstrCSV_Read_Path = mXml画面定義.Xml取込パス
-                .mstrCSV_Raed_Name = gstrCsvFileName
+                .mstrCSV_Read_Name = gstrCsvFileName
             End If
 
             .mstrCSV_Read_Title = Replace(Replace(gHeaderTitle, "　", ""), " ", "") & "_" & gstrPGMID & ".csv"
@@ -829,7 +829,7 @@ Public Class mFrmMT1267
                 Case 0  'OK
                     ' Only status 0 goes on to validate the file. Status 1 is cancel, 2 is no
                     ' file, and 3 fails without a message.
-                    FncCSV検索処理 = FncCSV_File_Cheak(.mstrCSV_Read_File_Name)
+                    FncCSV検索処理 = FncCSV_File_Check(.mstrCSV_Read_File_Name)
                 Case 1 '中止
                     With gobjCommDB
                         If .FncGET_MSG(21, 21) Then
@@ -857,11 +857,11 @@ Public Class mFrmMT1267
     ''' least one data row. On success it sets gstrCSV_File_Name and gstrCSV_File_Co. The file is
     ''' read with the system's default ANSI code page.
     ''' </summary>
-    Private Function FncCSV_File_Cheak(ByVal strFile As String) As Boolean
+    Private Function FncCSV_File_Check(ByVal strFile As String) As Boolean
         Dim stdRead As System.IO.StreamReader
         stdRead = New StreamReader(strFile, System.Text.Encoding.Default)
 
-        FncCSV_File_Cheak = True
+        FncCSV_File_Check = True
         Dim strDATA As String
         Dim aryData() As String
         Dim strMsg As String
@@ -881,7 +881,7 @@ Public Class mFrmMT1267
             If gint1LineFlag > 0 And intCo = 1 And gstr種別 <> "" Then
                 If Not aryData(0).Trim = gstr種別.Trim Then
                     MsgBox("ファイルの種別が違います。")
-                    FncCSV_File_Cheak = False
+                    FncCSV_File_Check = False
                     Exit Do
                 End If
             End If
@@ -894,7 +894,7 @@ Public Class mFrmMT1267
                         MsgBox("ファイルフォーマットエラーがありました" & vbCrLf & vbCrLf & "行番号 : " & Format(intCo, "#0") _
                                 & vbCrLf & "カラムが : " & Format(aryData.Length, "#0") & " カラムしかありません。")
 
-                        FncCSV_File_Cheak = False
+                        FncCSV_File_Check = False
                         Exit Do
                     End If
                 End If
@@ -906,7 +906,7 @@ Public Class mFrmMT1267
                         MsgBox("ファイルフォーマットエラーがありました" & vbCrLf & vbCrLf & "行番号 : " & Format(intCo, "#0") _
                                 & vbCrLf & "カラムが : " & Format(aryData.Length, "#0") & " カラムしかありません。")
 
-                        FncCSV_File_Cheak = False
+                        FncCSV_File_Check = False
                         Exit Do
                     End If
                 End If
@@ -921,7 +921,7 @@ Public Class mFrmMT1267
                     MsgBox("ファイルフォーマットエラーがありました" & vbCrLf & vbCrLf & "行番号 : " & Format(intCo, "#0") _
                                 & vbCrLf & "カラムが : " & Format(aryData.Length, "#0") & " カラムしかありません。")
 
-                    FncCSV_File_Cheak = False
+                    FncCSV_File_Check = False
                     Exit Do
                 End If
             End If
@@ -929,7 +929,7 @@ Public Class mFrmMT1267
 
         stdRead.Close()
 
-        If FncCSV_File_Cheak Then
+        If FncCSV_File_Check Then
             gstrCSV_File_Name = strFile
             ' The result counts data rows only: with both flags set, a 12-line file gives 10. A
             ' file with no data rows after the configured header lines is rejected.
@@ -941,7 +941,7 @@ Public Class mFrmMT1267
             End If
             If intCo < 1 Then
                 MsgBox("有効なデーターがありません。")
-                FncCSV_File_Cheak = False
+                FncCSV_File_Check = False
             Else
                 ' This count is shown as the read count and later becomes the progress bar maximum
                 ' during the read.
@@ -984,7 +984,7 @@ Public Class mFrmMT1267
 
             ''一行目の処理 種別であれば次へ
             intRec1 += 1
-            ' These are the same skipping rules as in FncCSV_File_Cheak. intLine numbers only data
+            ' These are the same skipping rules as in FncCSV_File_Check. intLine numbers only data
             ' rows from 1, so it matches the read count and the gudtSyohn_Otc index.
             If intRec1 = 1 Then
                 If gint1LineFlag > 0 Or gint2LineFlag > 0 Then
@@ -1105,18 +1105,18 @@ Public Class mFrmMT1267
         If FncNumeric_check(strData, intNumeric) Then
             If FncZero_check(strData, intZero, intNumeric) Then
                 If FncByte_check(strData, intByte, intNumeric) Then
-                    FncFncCSV_Data_Set(intLine, intXml, strData)
+                    FncCSV_Data_Set(intLine, intXml, strData)
                 Else
-                    FncFncCSV_Data_Set(intLine, 90, "1")
-                    FncFncCSV_Data_Set(intLine, 91, strName & "(B)")
+                    FncCSV_Data_Set(intLine, 90, "1")
+                    FncCSV_Data_Set(intLine, 91, strName & "(B)")
                 End If
             Else
-                FncFncCSV_Data_Set(intLine, 90, "1")
-                FncFncCSV_Data_Set(intLine, 91, strName & "(Z)")
+                FncCSV_Data_Set(intLine, 90, "1")
+                FncCSV_Data_Set(intLine, 91, strName & "(Z)")
             End If
         Else
-            FncFncCSV_Data_Set(intLine, 90, "1")
-            FncFncCSV_Data_Set(intLine, 91, strName & "(N)")
+            FncCSV_Data_Set(intLine, 90, "1")
+            FncCSV_Data_Set(intLine, 91, strName & "(N)")
         End If
 
     End Function
@@ -1172,10 +1172,10 @@ Public Class mFrmMT1267
 
     End Function
 
-    Private Function FncFncCSV_Data_Set(ByVal intLine As Integer, _
+    Private Function FncCSV_Data_Set(ByVal intLine As Integer, _
                                     ByVal intXml As Integer, _
                                     ByVal strData As String) As Boolean
-        FncFncCSV_Data_Set = True
+        FncCSV_Data_Set = True
         Dim strName As String
         Dim intCheck As Integer
 
@@ -1431,7 +1431,7 @@ Public Class mFrmMT1267
 
     Private Function subPDFFile_Out() As Integer
         Dim strFile_Name As String
-        Dim intFine_Status As Integer
+        Dim intFile_Status As Integer
 
         ' This reuses the CSV write dialog with a PDF filter and name. The caller opens the print
         ' dialog only when status 0 is returned.
@@ -1442,23 +1442,23 @@ Public Class mFrmMT1267
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
         strFile_Name = gobjCommDB.mstrCSV_Write_File_Name
-        intFine_Status = gobjCommDB.mintCSV_Write_Status
+        intFile_Status = gobjCommDB.mintCSV_Write_Status
 
-        If intFine_Status = 0 Then
+        If intFile_Status = 0 Then
             With gobjCommDB
                 If .FncGET_MSG(29, 29) Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
             End With
             CntFP.cntsubFP_Disp(5)
-        ElseIf intFine_Status = 1 Then
+        ElseIf intFile_Status = 1 Then
             With gobjCommDB
                 If .FncGET_MSG(21, 21) Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
                 End If
                 CntFP.cntsubFP_Disp(5)
             End With
-        ElseIf intFine_Status = 2 Then
+        ElseIf intFile_Status = 2 Then
             With gobjCommDB
                 If .FncGET_MSG(22, 22) Then
                     CntFP.mcntFPstrMsg = .mstrMsg_1
@@ -1473,7 +1473,7 @@ Public Class mFrmMT1267
                 CntFP.cntsubFP_Disp(5)
             End With
         End If
-        Return intFine_Status
+        Return intFile_Status
     End Function
 
     Private Sub sub実行処理()
