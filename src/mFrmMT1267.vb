@@ -277,14 +277,14 @@ Public Class mFrmMT1267
     End Sub
 
     ''' <summary>
-    ''' Keys.F1 to Keys.F24 are 112 to 135, so subtracting 111 gives panel slots 1 to 24. Shift
-    ''' switches the panel display while held, and KeyUp switches it back.
+    ''' Keys.F1 to Keys.F24 become panel slots 1 to 24. Shift switches the panel display while
+    ''' held, and KeyUp switches it back.
     ''' </summary>
     Private Sub FrmMT1267_KeyDown(ByVal sender As Object, ByVal e As System.Windows.Forms.KeyEventArgs) Handles Me.KeyDown
         If e.KeyCode = Keys.ShiftKey Then
             CntFP.cntsubFP_Disp(2)
-        ElseIf e.KeyCode >= 112 And e.KeyCode <= 135 Then
-            CntFP.cntFkey_Down_Chk(CInt(e.KeyCode) - 111)
+        ElseIf e.KeyCode >= Keys.F1 And e.KeyCode <= Keys.F24 Then
+            CntFP.cntFkey_Down_Chk(e.KeyCode - Keys.F1 + 1)
         ElseIf e.KeyCode = Keys.Home Then
         End If
 
