@@ -2,8 +2,6 @@ Option Strict Off
 Option Explicit On
 Imports System
 Imports System.Data.OracleClient
-Imports ActiveReports
-Imports ActiveReports.Export.Pdf
 
 Imports System.Xml.Serialization
 Imports System.IO
@@ -592,13 +590,6 @@ Public Class mFrmMT1267
     End Sub
 
     Private Sub subＣＳＶ書出処理()
-        Dim i処理区分 As Integer
-        Dim str処理内容 As String
-        Dim str処理区分 As String
-        Dim strMsg As String
-        Dim strMSSG As String
-        Dim intError As Integer
-        Dim strFile_Name As String
         Dim intFile_Status As Integer
 
 
@@ -619,7 +610,6 @@ Public Class mFrmMT1267
         gobjCommDB.mstrCSV_Write_Filter = "CSVファイル(*.csv)|*.CSV"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".CSV"
         gobjCommDB.pfcCSV_Write_Main()
-        strFile_Name = gobjCommDB.mstrCSV_Write_File_Name
         intFile_Status = gobjCommDB.mintCSV_Write_Status
 
         ' The last write path is remembered only after the head, the column line and all error
@@ -687,15 +677,9 @@ Public Class mFrmMT1267
     End Function
 
     Private Function fncCSV_Write_Title() As Boolean
-        Dim strWrite_Item, ForBuf As String
+        Dim strWrite_Item As String
         Dim intI As Integer
         Dim blnFind As Boolean
-
-        Dim Title(7) As String
-        intI = 1
-        Title(1) = gudt帳票ヘッダー項目Data(intI).mstrHeaderNm1
-        Title(2) = gudt帳票ヘッダー項目Data(intI).mstrHeaderNm2
-        Title(3) = gudt帳票ヘッダー項目Data(intI).mstrHeaderNm3
 
         strWrite_Item = ""
         intI = 0
@@ -719,9 +703,8 @@ Public Class mFrmMT1267
     End Function
 
     Private Function fncCSV_Write_Item() As Boolean
-        Dim intCSV_Write_Co, intI As Integer
+        Dim intI As Integer
         Dim strDATA As String
-        intCSV_Write_Co = 0
         fncCSV_Write_Item = True
 
 
@@ -771,7 +754,6 @@ Public Class mFrmMT1267
 
     Private Function FncCSV検索処理() As Boolean
         Dim FrmMT1267_選択 As FrmMT1267_選択
-        Dim blnFind As Boolean
         FncCSV検索処理 = True
         With gobjCommDB
             If .gintSYS_TYPE = 1 And .gint社内TS = 0 Then
@@ -864,11 +846,7 @@ Public Class mFrmMT1267
         FncCSV_File_Check = True
         Dim strDATA As String
         Dim aryData() As String
-        Dim strMsg As String
-        Dim intRec1 As Integer
-        Dim intRec2 As Integer
         Dim intCo As Integer
-        Dim intI As Integer
 
         intCo = 0
 
@@ -961,11 +939,8 @@ Public Class mFrmMT1267
         FncCSV読込処理 = True
         Dim strDATA As String
         Dim aryData() As String
-        Dim strMsg As String
         Dim intRec1 As Integer
-        Dim intRec2 As Integer
         Dim intLine As Integer
-        Dim intI As Integer
         gintOK_Co = 0
         gintNG_Co = 0
 
@@ -1038,9 +1013,7 @@ Public Class mFrmMT1267
         ' checked.
         ReDim Preserve gudtSyohn_Otc(intLine)
         SubGobjSyohn_New(intLine)
-        Dim strBox() As String
         Dim aryData() As String
-        Dim strErrorMsg As String
         Dim intI As Integer
         Dim intJ As Integer
         aryData = Split(strData, ",")
@@ -1076,12 +1049,10 @@ Public Class mFrmMT1267
     ''' </summary>
     Private Function FncCSV_Data_Check_Main(ByVal intLine As Integer, ByVal intXml As Integer, ByVal strData As String) As Boolean
         FncCSV_Data_Check_Main = True
-        Dim intI As Integer
         Dim strName As String
         Dim intNumeric As Integer       '0 文字列 1数値
         Dim intZero As Integer          '0 許可　1不可
         Dim intByte As Integer          '0 無制限 1以上バイト数
-        Dim intCHeck As Integer         '0 無し 1あり
         strName = gudt項目Data(intXml).strName.Trim
         intNumeric = gudt項目Data(intXml).intNumeric
         intZero = gudt項目Data(intXml).intZero
@@ -1150,7 +1121,6 @@ Public Class mFrmMT1267
                                 ByVal intnumeric As Integer) As Boolean
         FncByte_check = True
         Dim intLen As Integer
-        Dim i9Max As Integer
         Dim lng9Max As Long
         If intnumeric = 0 Then
             ' Text length is measured in Shift_JIS bytes, where a full-width character takes 2.
@@ -1430,7 +1400,6 @@ Public Class mFrmMT1267
     End Sub
 
     Private Function subPDFFile_Out() As Integer
-        Dim strFile_Name As String
         Dim intFile_Status As Integer
 
         ' This reuses the CSV write dialog with a PDF filter and name. The caller opens the print
@@ -1441,7 +1410,6 @@ Public Class mFrmMT1267
         gobjCommDB.mstrCSV_Write_Filter = "PDFファイル(*.pdf)|*.PDF"
         gobjCommDB.mstrCSV_Write_Filter_Chk = ".PDF"
         gobjCommDB.pfcCSV_Write_Main()
-        strFile_Name = gobjCommDB.mstrCSV_Write_File_Name
         intFile_Status = gobjCommDB.mintCSV_Write_Status
 
         If intFile_Status = 0 Then
@@ -1487,7 +1455,6 @@ Public Class mFrmMT1267
     Private Sub sub実行処理_Main()
         Dim blnWrite_Chk As Boolean
         Dim intRead_Co As Integer
-        Dim intPara1 As Integer
         Dim intI As Integer
         intRead_Co = CInt(lblRead_Co.Text)
         blnWrite_Chk = True
